@@ -503,7 +503,9 @@ Public Class Form1
         For Each ffile In files
 
 
-            Dim READER As XmlTextReader = New XmlTextReader(ffile)
+            ' Opened as a file stream: XmlTextReader(String) resolves the name as a URL, and under
+            ' Mono that turns the "/" which GetFiles puts before the file name into "\".
+            Dim READER As XmlTextReader = New XmlTextReader(System.IO.File.OpenRead(ffile))
 
             Dim sPlayerID As String = ""
             Dim sCurrentHole As String = ""
