@@ -1007,7 +1007,7 @@ Public Class Form1
         Try
             Dim wRequest As System.Net.WebRequest = System.Net.WebRequest.Create(sURL)
 
-            Dim wResponse As System.Net.WebResponse = wRequest.GetResponse()
+            Using wResponse As System.Net.WebResponse = wRequest.GetResponse()
 
             Console.WriteLine(CType(wResponse, System.Net.HttpWebResponse).StatusDescription)
 
@@ -1023,6 +1023,7 @@ Public Class Form1
 
             reader.Close()
             wResponse.Close()
+            End Using
         Catch e As Exception
 
             MessageBox.Show(e.Message)
@@ -1381,8 +1382,8 @@ Public Class Form1
     End Function
 
     Private Sub gridPlayersOfInterest_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles gridPlayersOfInterest.CellContentClick
-        ' Only the Follow column toggles, flipping the value GetRowChcked reads.
-        If e.ColumnIndex = 0 Then
+        ' Only the Follow column's rows toggle, flipping the value GetRowChcked reads; its header (row -1) does not.
+        If e.ColumnIndex = 0 AndAlso e.RowIndex >= 0 Then
             Dim bChkd As Boolean = GetRowChcked(gridPlayersOfInterest, e.RowIndex, 0)
             If bChkd Then
                 gridPlayersOfInterest.Rows(e.RowIndex).Cells(0).Value = False

@@ -103,6 +103,7 @@ Public Class JobTests
         Dim f As Form1 = StartRound1("")
         Dim gPlayers As DataGridView = Ctl(Of DataGridView)(f, "gridPlayersOfInterest")
         CallPrivate(f, "gridPlayersOfInterest_CellContentClick", gPlayers, New DataGridViewCellEventArgs(0, 1))
+        CallPrivate(f, "gridPlayersOfInterest_CellContentClick", gPlayers, New DataGridViewCellEventArgs(0, -1))
         LinkSaveAndCheck(f, "12345|")
         CallPrivate(f, "gridPlayersOfInterest_CellContentClick", gPlayers, New DataGridViewCellEventArgs(0, 1))
         LinkSaveAndCheck(f, "")
