@@ -32,12 +32,12 @@ Public Class frmHTTP
             _oListener = New HttpListener
             _oListener.Prefixes.Add("http://localhost:" & sPort & "/")
             _oListener.Start()
-            ShowLine("Listening on http://localhost:" & sPort & "/")
+            ShowLine(txtLog, "Listening on http://localhost:" & sPort & "/")
             Dim thListen As New Threading.Thread(AddressOf ListenLoop)
             thListen.IsBackground = True
             thListen.Start()
         Catch ex As Exception
-            ShowLine("Failed to listen on port " & sPort & ": " & ex.Message)
+            ShowLine(txtLog, "Failed to listen on port " & sPort & ": " & ex.Message)
         End Try
     End Sub
 
@@ -49,7 +49,7 @@ Public Class frmHTTP
                     Dim sBody As String = New IO.StreamReader(oContext.Request.InputStream).ReadToEnd()
                     If ReadMessage(sBody) = False Then oContext.Response.StatusCode = 400
                 Else
-                    ShowLine(oContext.Request.HttpMethod & " request, nothing to read")
+                    ShowLine(txtLog, oContext.Request.HttpMethod & " request, nothing to read")
                 End If
                 oContext.Response.Close()
             Loop
@@ -66,7 +66,7 @@ Public Class frmHTTP
             _iMsgCount = _iMsgCount + 1
             Dim sFile As String = IO.Path.Combine(GetTempFolder(), "HTTP" & _iMsgCount.ToString & ".xml")
             WriteCompleteFile(sFile, sBody)
-            ShowLine("XML message saved to " & sFile)
+            ShowLine(txtLog, "XML message saved to " & sFile)
             BeginInvoke(New MethodInvoker(Sub() RaiseEvent eUpdate(sFile)))
             Return True
         End If
@@ -83,14 +83,14 @@ Public Class frmHTTP
             Dim dDist As Double = Convert.ToDouble(oShot("distanceToPin"), CultureInfo.InvariantCulture)
 
             If _sSelectedPlayers.Split("|").Contains(sPlayerID) = False Then
-                ShowLine("Left out shot " & sShotNum & " on hole " & sHole & ": player " & sPlayerID & " is not selected")
+                ShowLine(txtLog, "Left out shot " & sShotNum & " on hole " & sHole & ": player " & sPlayerID & " is not selected")
                 Return True
             End If
-            ShowLine("Shot " & sShotNum & " on hole " & sHole & " for player " & sPlayerID)
+            ShowLine(txtLog, "Shot " & sShotNum & " on hole " & sHole & " for player " & sPlayerID)
             BeginInvoke(New MethodInvoker(Sub() RaiseEvent eDecodedUpdate(sPlayerID, sHole, sShotNum, sShotTime, sArea, sXYZ, dDist)))
             Return True
         Catch ex As Exception
-            ShowLine("Unreadable message: " & ex.Message)
+            ShowLine(txtLog, "Unreadable message: " & ex.Message)
             Return False
         End Try
     End Function
@@ -98,14 +98,6 @@ Public Class frmHTTP
     Private Function InvariantText(ByVal oValue As Object) As String
         Return Convert.ToString(oValue, CultureInfo.InvariantCulture)
     End Function
-
-    Private Sub ShowLine(ByVal sLine As String)
-        If InvokeRequired Then
-            BeginInvoke(New MethodInvoker(Sub() ShowLine(sLine)))
-            Exit Sub
-        End If
-        txtLog.AppendText(sLine & Environment.NewLine)
-    End Sub
 
     Private Sub frmHTTP_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         'frees the port, so the next click can listen on it again

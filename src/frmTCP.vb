@@ -20,12 +20,12 @@ Public Class frmTCP
         Try
             Dim oListener As New TcpListener(IPAddress.Loopback, ToInt(sPort))
             oListener.Start()
-            ShowLine("Listening on port " & sPort)
+            ShowLine(txtLog, "Listening on port " & sPort)
             Dim thListen As New Threading.Thread(Sub() ListenLoop(oListener))
             thListen.IsBackground = True
             thListen.Start()
         Catch ex As Exception
-            ShowLine("Failed to listen on port " & sPort & ": " & ex.Message)
+            ShowLine(txtLog, "Failed to listen on port " & sPort & ": " & ex.Message)
         End Try
     End Sub
 
@@ -38,21 +38,13 @@ Public Class frmTCP
                 _iMsgCount = _iMsgCount + 1
                 Dim sFile As String = IO.Path.Combine(GetTempFolder(), "TCP" & _iMsgCount.ToString & ".xml")
                 WriteCompleteFile(sFile, sMsg)
-                ShowLine("Message " & _iMsgCount.ToString & " (" & sMsg.Length.ToString & " chars) saved to " & sFile)
+                ShowLine(txtLog, "Message " & _iMsgCount.ToString & " (" & sMsg.Length.ToString & " chars) saved to " & sFile)
                 BeginInvoke(New MethodInvoker(Sub() RaiseEvent eUpdate(sFile)))
             Catch ex As Exception
-                ShowLine("Failed to read message: " & ex.Message)
+                ShowLine(txtLog, "Failed to read message: " & ex.Message)
             End Try
             oClient.Close()
         Loop
-    End Sub
-
-    Private Sub ShowLine(ByVal sLine As String)
-        If InvokeRequired Then
-            BeginInvoke(New MethodInvoker(Sub() ShowLine(sLine)))
-            Exit Sub
-        End If
-        txtLog.AppendText(sLine & Environment.NewLine)
     End Sub
 
     Private Sub frmTCP_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing

@@ -3,7 +3,7 @@ Imports System.IO
 
 ''' <summary>
 ''' Small helpers that Form1, frmTCP and frmHTTP share: numbers and times from the feed's text,
-''' CSV fields, whole-file reads and writes, and the program's folders and settings.
+''' CSV fields, whole-file reads and writes, the listeners' log, and the program's folders and settings.
 ''' </summary>
 Public Module modGeneral
 
@@ -75,6 +75,17 @@ Public Module modGeneral
     ''' </summary>
     Public Sub StartNewApp(ByVal sApp As String, ByVal sArgs As String, ByVal b1 As Boolean, ByVal b2 As Boolean, ByVal b3 As Boolean)
         Process.Start(sApp, Chr(34) & sArgs & Chr(34))
+    End Sub
+
+    ''' <summary>
+    ''' Adds a line to a listener window's log, from any thread.
+    ''' </summary>
+    Public Sub ShowLine(ByVal txtLog As TextBox, ByVal sLine As String)
+        If txtLog.InvokeRequired Then
+            txtLog.BeginInvoke(New MethodInvoker(Sub() ShowLine(txtLog, sLine)))
+            Exit Sub
+        End If
+        txtLog.AppendText(sLine & Environment.NewLine)
     End Sub
 
     ''' <summary>
