@@ -242,7 +242,7 @@ Public Class Form1
     End Function
 
 
-    Private Function ExtractSRTPayers(ByVal sRequiredRound As String, ByVal sCSV As String) As Boolean
+    Private Function ExtractSRTPlayers(ByVal sRequiredRound As String, ByVal sCSV As String) As Boolean
         'create a CSV file with the list of players for the round number we are interested.
 
         Dim sXMLFile As String = "c:\temp\msgs\Pairings-" & sRequiredRound & ".xml"
@@ -780,7 +780,7 @@ Public Class Form1
             If bOK = False Then Return False
         End If
         If sPlayerId = "29491" Then
-            PlayerID = PlayerID
+            sPlayerId = sPlayerId
         End If
 
         Dim bFoundChecked = False
@@ -812,8 +812,8 @@ Public Class Form1
     Private Function CompileClickedList(chkedList As CheckedListBox) As String
 
         Dim sRes As String = ""
-        For Each oo In chkedList.CheckedItems
-            Dim sItem As String = oo
+        For Each oItem In chkedList.CheckedItems
+            Dim sItem As String = oItem
             If sItem.Contains(",") Then sItem = getCSVField(0, sItem, ",")
             sRes = sRes & sItem & "|"
         Next
@@ -859,14 +859,14 @@ Public Class Form1
         Dim sRes As String = ""
         For i = 0 To g.Rows.Count - 1
 
-            Dim bNotese As Boolean = False
+            Dim bChkd As Boolean = False
             Dim oCbox As DataGridViewCheckBoxCell
             oCbox = g.Rows(i).Cells(0)
             Try
-                If oCbox.Value = True Then bNotese = True
+                If oCbox.Value = True Then bChkd = True
             Catch
             End Try
-            If bNotese Then
+            If bChkd Then
                 Dim sItem As String = g.Rows(i).Cells(1).Value.ToString
                 sRes = sRes & sItem & "|"
             End If
@@ -1048,7 +1048,7 @@ Public Class Form1
         'check the fastmap folder (c:\temp\daldarix since homedir at first) for player file.  If not exist then create 'file to START adding names to folow.
 
 
-        ExtractSRTPayers(txtRound.Text, txtFastMap.Text & "\players" & txtRound.Text & ".csv")
+        ExtractSRTPlayers(txtRound.Text, txtFastMap.Text & "\players" & txtRound.Text & ".csv")
         LoadPlayerList()
 
     End Sub
@@ -1221,14 +1221,14 @@ Public Class Form1
                     Dim sFirstNameNew As String = GetFirstName(sPlayerID)
 
                     'CONVERT THE X & Y TO UTM29N
-                    Dim dLat As Double = 0
-                    Dim dLon As Double = 0
+                    Dim dX As Double = 0
+                    Dim dY As Double = 0
                     ' Field 1 goes in before field 0, and the two results are written in output
                     ' order with Z fixed at 0.000. String.Format uses the current culture, so the
                     ' CSV keeps three coordinate fields only where the decimal separator is not a
                     ' comma.
-                    oTrans.LatLonToUTM29N(getCSVFieldN(1, sCurrentXYZ, ","), getCSVFieldN(0, sCurrentXYZ, ","), dLat, dLon)
-                    sCurrentXYZ = String.Format("{0},{1},0.000", dLat, dLon)
+                    oTrans.LatLonToUTM29N(getCSVFieldN(1, sCurrentXYZ, ","), getCSVFieldN(0, sCurrentXYZ, ","), dX, dY)
+                    sCurrentXYZ = String.Format("{0},{1},0.000", dX, dY)
 
 
                     ' Same layout as in ReadShotLinkXML, but names come only from the players
