@@ -418,7 +418,6 @@ Public Class Form1
     ''' renamed instead of dropped, and sShotSeq and iModShotSecs are updated for the caller.
     ''' </summary>
     Private Function isNewShot(ByVal sPlayerID As String, ByVal sHole As String, ByRef sShotSeq As String, ByVal sNewXYZ As String, ByRef iModShotSecs As Integer) As Boolean
-        Dim bNew As Boolean = True
         For iRow = 0 To gridRAW.Rows.Count - 1
             Dim sID As String = gridRAW.Rows(iRow).Cells(0).Value.ToString
             If sID = sPlayerID Then
@@ -428,12 +427,10 @@ Public Class Form1
                     If sRowShotNum = sShotSeq Then
                         Dim sRowXYZ As String = gridRAW.Rows(iRow).Cells(7).Value.ToString
                         If sRowXYZ.Contains(sNewXYZ) Then
-                            bNew = False
-                            Return bNew
+                            Return False
                         Else
-                            Dim sNewSeq As String = "9" & sShotSeq
                             iModShotSecs = iModShotSecs + 1
-                            sShotSeq = sNewSeq
+                            sShotSeq = "9" & sShotSeq
                             ' Setting -1 makes Next resume at row 0, so the renamed number is
                             ' checked against every row again. Each clash adds another 9 and one
                             ' second: "3" clashing twice becomes "993" with iModShotSecs = 2.
@@ -446,7 +443,7 @@ Public Class Form1
                 End If
             End If
         Next
-        Return bNew
+        Return True
 
     End Function
     ''' <summary>
@@ -455,7 +452,6 @@ Public Class Form1
     ''' </summary>
     Private Function isNewShot2(ByVal sPlayerID As String, ByVal sHole As String, sShotTime As String, ByRef sCurrentXYZShotNum As String) As Boolean
         'now using the time to differentiste shots, created g=by fastmap as the shotnum gets stuck sometimes
-        Dim bNew As Boolean = True
         For iRow = 0 To gridRAW.Rows.Count - 1
             Dim sID As String = gridRAW.Rows(iRow).Cells(0).Value.ToString
             If sID = sPlayerID Then
@@ -463,8 +459,7 @@ Public Class Form1
                 If sRowHole = sHole Then
                     Dim sRowShotNum As String = gridRAW.Rows(iRow).Cells(4).Value.ToString
                     If sRowShotNum = sCurrentXYZShotNum Then
-                        Dim sNewSeq As String = "9" & sCurrentXYZShotNum
-                        sCurrentXYZShotNum = sNewSeq
+                        sCurrentXYZShotNum = "9" & sCurrentXYZShotNum
                     End If
                     Dim sRowTime As String = gridRAW.Rows(iRow).Cells(6).Value.ToString
                     If sRowTime = sShotTime Then
@@ -474,7 +469,7 @@ Public Class Form1
                 End If
             End If
         Next
-        Return bNew
+        Return True
 
     End Function
     Private Sub ReadShotLinkXML(ByVal sSingleXMLFile As String, sCSV As String, bAll As Boolean)
@@ -738,9 +733,7 @@ Public Class Form1
 
             For iRow = 0 To gridRAW.Rows.Count - 1
                 If gridRAW.Rows(iRow).Selected Then
-                    Dim sRowCSV As String = ""
-                    sRowCSV = gridRAW.Rows(iRow).Cells(7).Value.ToString
-                    sw.WriteLine(sRowCSV)
+                    sw.WriteLine(gridRAW.Rows(iRow).Cells(7).Value.ToString)
                 End If
             Next
 
@@ -860,10 +853,8 @@ Public Class Form1
         For i = 0 To g.Rows.Count - 1
 
             Dim bChkd As Boolean = False
-            Dim oCbox As DataGridViewCheckBoxCell
-            oCbox = g.Rows(i).Cells(0)
             Try
-                If oCbox.Value = True Then bChkd = True
+                If g.Rows(i).Cells(0).Value = True Then bChkd = True
             Catch
             End Try
             If bChkd Then
@@ -1260,9 +1251,7 @@ Public Class Form1
 
             For iRow = 0 To gridRAW.Rows.Count - 1
                 If gridRAW.Rows(iRow).Selected Then
-                    Dim sRowCSV As String = ""
-                    sRowCSV = gridRAW.Rows(iRow).Cells(7).Value.ToString
-                    sw.WriteLine(sRowCSV)
+                    sw.WriteLine(gridRAW.Rows(iRow).Cells(7).Value.ToString)
                 End If
             Next
 
@@ -1317,7 +1306,6 @@ Public Class Form1
 
     Private Sub lnkSelectAll_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkSelectAll.LinkClicked
 
-        Dim sRes As String = ""
         For i = 0 To gridPlayersOfInterest.Rows.Count - 1
             gridPlayersOfInterest.Rows(i).Cells(0).Value = True
 
@@ -1373,7 +1361,6 @@ Public Class Form1
     ''' </summary>
     Private Function GetRowChcked(g As DataGridView, i As Integer, c As Integer) As Boolean
         Dim bChkd As Boolean = False
-        Dim oCbox As DataGridViewCheckBoxCell
         Try
             If gridPlayersOfInterest.Rows(i).Cells(0).Value = True Then bChkd = True
         Catch
