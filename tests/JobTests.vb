@@ -3,7 +3,7 @@ Imports System.Net.Sockets
 Imports syveLor
 
 ''' <summary>
-''' One test for each job that Form1 offers, run through its own handlers.
+''' One test for each of Form1's links, listeners and saved settings, run through its own handlers.
 ''' </summary>
 Public Class JobTests
 

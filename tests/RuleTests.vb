@@ -1,7 +1,8 @@
 Imports syveLor
 
 ''' <summary>
-''' The rules that the jobs rest on, each group through Form1's own functions.
+''' The rules under Form1's links and listeners (ignored areas and distances, holes and players of
+''' interest, repeated shots, player IDs, coordinates), each group through Form1's own functions.
 ''' </summary>
 Public Class RuleTests
 
